@@ -15,7 +15,7 @@ Public Class C4GroupEntry
     ''' time on disk.
     ''' </summary>
     Friend Sub New(ByVal Filename As String)
-        Me.Content = IO.File.ReadAllText(Filename, Helper.StdEncoding)
+        Me.Content = Helper.StdEncoding.GetString(IO.File.ReadAllBytes(Filename))
         Me.FileName = IO.Path.GetFileName(Filename)
         Me.LastModifyTime = IO.File.GetLastWriteTime(Filename)
     End Sub

@@ -182,7 +182,7 @@ Public Class C4GroupFolder
         Next
         ' Offsets and sizes index this string by character; nested folders are parsed
         ' recursively from their slice with the same layout.
-        Dim srData As New StreamReader(msData, Helper.StdEncoding)
+        Dim srData As New StreamReader(msData, Helper.StdEncoding, False)
         Dim cnt As String = srData.ReadToEnd()
         For Each Entry As C4GroupBaseEntry In Me.SubEntries
             If TypeOf Entry Is C4GroupEntry Then
