@@ -313,8 +313,21 @@ Public Class C4GroupDocument
                 Exit Sub
             End If
 
+            SetOriginalPackage(_ActiveFolder, dlg.IsOriginalPackage, dlg.ApplyChangesToSubFolders)
+            UpdateAuthor(_ActiveFolder)
+            TemporaryFiles.ForceUpdate(_ActiveFolder)
+            Unsaved = True
             UpdateView(False)
         End Using
+    End Sub
+
+    ' Sets the flag on the folder and, with SubFolders, on every folder below it
+    Private Shared Sub SetOriginalPackage(ByVal Folder As C4GroupFolder, ByVal Value As Boolean, ByVal SubFolders As Boolean)
+        Folder.IsOriginalPackage = Value
+        If Not SubFolders Then Exit Sub
+        For Each entry In Folder.SubEntries
+            If TypeOf entry Is C4GroupFolder Then SetOriginalPackage(entry, Value, True)
+        Next
     End Sub
 
 

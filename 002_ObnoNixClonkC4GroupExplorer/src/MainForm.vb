@@ -147,6 +147,8 @@ Public Class MainForm
     End Function
 
     Public Sub RemoveDocumentUI(ByVal UI As IDocumentUI) Implements IUserInterface.RemoveDocumentUI
+        ' Mono's TabControl keeps a removed last page selected and fails when the focus moves on.
+        If tcDocuments.TabCount = 1 Then tcDocuments.SelectedIndex = -1
         tcDocuments.TabPages.Remove(DirectCast(UI, DocumentTabPage))
         DirectCast(UI, DocumentTabPage).Dispose()
         UpdateActivePage()
