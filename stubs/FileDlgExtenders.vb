@@ -17,14 +17,14 @@ Namespace FileDlgExtenders
                 If FileDialog.ShowDialog(owner) <> DialogResult.OK Then Return DialogResult.Cancel
                 Dim Result As DialogResult
                 Using Window As New Form With {.Text = FileDialog.Title, .FormBorderStyle = FormBorderStyle.FixedDialog,
-                        .MinimizeBox = False, .MaximizeBox = False, .ShowInTaskbar = False,
-                        .StartPosition = FormStartPosition.CenterParent, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
-                    Dim Buttons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .AutoSize = True, .FlowDirection = FlowDirection.RightToLeft}
+                        .MinimizeBox = False, .MaximizeBox = False, .ShowInTaskbar = False, .StartPosition = FormStartPosition.CenterParent}
+                    Dim Buttons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 35, .FlowDirection = FlowDirection.RightToLeft}
                     Dim CancelButton As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel}
                     Dim OKButton As New Button With {.Text = "OK", .DialogResult = DialogResult.OK}
                     Buttons.Controls.AddRange(New Control() {CancelButton, OKButton})
                     Window.AcceptButton = OKButton
                     Window.CancelButton = CancelButton
+                    Window.ClientSize = New Size(Width, Height + Buttons.Height)
                     Dock = DockStyle.Fill
                     Window.Controls.Add(Me)
                     Window.Controls.Add(Buttons)

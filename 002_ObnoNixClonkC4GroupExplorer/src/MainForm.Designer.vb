@@ -68,7 +68,7 @@ Partial Class MainForm
         Me.tbbProperties = New System.Windows.Forms.ToolStripButton
         Me.tbbSeparator8 = New System.Windows.Forms.ToolStripSeparator
         Me.tbbGoToParentFolder = New System.Windows.Forms.ToolStripButton
-        Me.txtAddress = New System.Windows.Forms.ToolStripTextBox
+        Me.txtAddress = New System.Windows.Forms.TextBox
         Me.dlgOpen = New System.Windows.Forms.OpenFileDialog
         Me.dlgAddFile = New System.Windows.Forms.OpenFileDialog
         Me.dlgExtractSingleFile = New System.Windows.Forms.SaveFileDialog
@@ -303,14 +303,14 @@ Partial Class MainForm
         '
         'tsMain
         '
-        Me.tsMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tbbNew, Me.tbbOpen, Me.tbbSave, Me.tbbSeparator6, Me.tbbCut, Me.tbbCopy, Me.tbbPaste, Me.tbbDelete, Me.tbbSeparator7, Me.tbbRename, Me.tbbExtract, Me.tbbCreateDirectory, Me.tbbProperties, Me.tbbSeparator8, Me.tbbGoToParentFolder, Me.txtAddress})
+        Me.tsMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tbbNew, Me.tbbOpen, Me.tbbSave, Me.tbbSeparator6, Me.tbbCut, Me.tbbCopy, Me.tbbPaste, Me.tbbDelete, Me.tbbSeparator7, Me.tbbRename, Me.tbbExtract, Me.tbbCreateDirectory, Me.tbbProperties, Me.tbbSeparator8, Me.tbbGoToParentFolder})
         Me.tsMain.Name = "tsMain"
         '
         'txtAddress
         '
+        Me.txtAddress.Dock = System.Windows.Forms.DockStyle.Top
         Me.txtAddress.Name = "txtAddress"
         Me.txtAddress.ReadOnly = True
-        Me.txtAddress.Size = New System.Drawing.Size(300, 25)
         '
         'tcDocuments
         '
@@ -324,8 +324,9 @@ Partial Class MainForm
         'MainForm
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(640, 440)
+        Me.ClientSize = New System.Drawing.Size(720, 460)
         Me.Controls.Add(Me.tcDocuments)
+        Me.Controls.Add(Me.txtAddress)
         Me.Controls.Add(Me.tsMain)
         Me.Controls.Add(Me.msMain)
         Me.MainMenuStrip = Me.msMain
@@ -385,7 +386,7 @@ Partial Class MainForm
     Friend WithEvents tbbProperties As System.Windows.Forms.ToolStripButton
     Friend WithEvents tbbSeparator8 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents tbbGoToParentFolder As System.Windows.Forms.ToolStripButton
-    Friend WithEvents txtAddress As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents txtAddress As System.Windows.Forms.TextBox
     Friend WithEvents dlgOpen As System.Windows.Forms.OpenFileDialog
     Friend WithEvents dlgAddFile As System.Windows.Forms.OpenFileDialog
     Friend WithEvents dlgExtractSingleFile As System.Windows.Forms.SaveFileDialog
