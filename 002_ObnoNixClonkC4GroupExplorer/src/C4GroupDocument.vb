@@ -413,15 +413,14 @@ Public Class C4GroupDocument
         If Not C4Registration.Instance.Registered Then Exit Sub
 
         ' Store the content temporarily
-        Dim cnt As New Collections.Specialized.StringCollection
+        Dim cnt As New List(Of String)
 
         For Each item As ListViewItem In ListView.SelectedItems
             cnt.Add(TemporaryFiles.GetTempFileName(item.Tag))
         Next
 
-        Dim dat As New DataObject
-
-        dat.SetFileDropList(cnt)
+        ' Mono's SetFileDropList stores a StringCollection, which no drop target can read: hand a String()
+        Dim dat As New DataObject(DataFormats.FileDrop, cnt.ToArray())
 
         ' Only Copy is offered, so the entries always stay in the archive after a drag.
         ListView.DoDragDrop(dat, DragDropEffects.Copy Or DragDropEffects.Scroll)

@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Linq
+Imports System.Reflection
 Imports ObnoNix.Clonk.C4Group
 Imports Xunit
 
@@ -98,6 +99,27 @@ Public Class EditJobTests
         Window.mnuGoToParentFolder.PerformClick()
         Window.mnuPaste.PerformClick()
         Assert.Equal("x.txt:hello|Sub:folder|y.txt:why", Shown(Document))
+
+        ' Dragged out and dropped back onto the list, an entry arrives as a file with its content
+        Dim List = ListOf(Document), Released As Boolean = False
+        AddHandler List.GiveFeedback,
+            Sub()
+                If Released Then Return
+                Released = True
+                ' The list has accepted the drag: release the button, which Mono's drag loop reads from its queue
+                Dim Msg = GetType(Control).Assembly.GetType("System.Windows.Forms.Msg")
+                GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage", BindingFlags.NonPublic Or BindingFlags.Static, Nothing,
+                    {GetType(IntPtr), Msg, GetType(IntPtr), GetType(IntPtr)}, Nothing).Invoke(Nothing, {List.Handle, [Enum].ToObject(Msg, &H202), IntPtr.Zero, IntPtr.Zero})
+            End Sub
+        Dim Asked = AnswerOverwriting("btnAutoRename")
+        Cursor.Position = List.PointToScreen(New Drawing.Point(List.Width \ 2, List.Height \ 2))
+        SelectItems(Document, "x.txt")
+        Raise(List, "OnItemDrag", New ItemDragEventArgs(MouseButtons.Left, List.SelectedItems(0)))
+        Dim Deadline = Date.Now.AddSeconds(10)
+        While Asked.Count = 0 AndAlso Date.Now < Deadline
+            Application.DoEvents()
+        End While
+        Assert.Equal("x.txt:hello|Sub:folder|y.txt:why|x (2).txt:hello", Shown(Document))
     End Sub
 
     <Fact>
