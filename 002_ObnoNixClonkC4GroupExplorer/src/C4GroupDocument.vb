@@ -575,7 +575,7 @@ Public Class C4GroupDocument
         entry.FileName = NewFilename
         UpdateAuthor(entry)
 
-        TemporaryFiles.ForceUpdate(ActiveFolder)
+        TemporaryFiles.ForceUpdate(entry)
 
         Unsaved = True
         UpdateView(False)
@@ -1016,6 +1016,7 @@ Public Class C4GroupDocument
         ' are relevant for the author tag 
         If TypeOf sender Is C4GroupEntryDocument Then
             UpdateAuthor(DirectCast(sender, C4GroupEntryDocument).Entry)
+            TemporaryFiles.ForceUpdate(DirectCast(sender, C4GroupEntryDocument).Entry)
         End If
     End Sub
 

@@ -44,9 +44,8 @@ End Function
 Public Shared Sub ForceUpdate(ByVal entry As C4GroupBaseEntry)
  ' Iterates a copy because keys are removed inside the loop.
  For Each curEntry As C4GroupBaseEntry In New List(Of C4GroupBaseEntry)(TempEntries.Keys)
-  If TypeOf curEntry Is C4GroupFolder AndAlso ( _
-   DirectCast(curEntry, C4GroupFolder).Contains(entry, True) _
-    OrElse curEntry Is entry) Then
+  If curEntry Is entry OrElse (TypeOf curEntry Is C4GroupFolder AndAlso _
+   DirectCast(curEntry, C4GroupFolder).Contains(entry, True)) Then
 
    ' The stale copy is still deleted on exit, and the next request extracts a fresh one.
    TempFiles.Add(TempEntries(curEntry))

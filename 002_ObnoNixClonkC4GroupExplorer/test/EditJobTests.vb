@@ -65,10 +65,14 @@ Public Class EditJobTests
 
     <Fact>
     Public Sub RenamesInPlace()
+        SelectItems(Document, "x.txt")
+        Window.mnuCopy.PerformClick()
         ' What the list view reports once the user has typed a name.
         Raise(ListOf(Document), "OnAfterLabelEdit", New LabelEditEventArgs(0, "a/b.txt"))
         Assert.Equal("a_b.txt:hello|Sub:folder", Shown(Document))
         Assert.Equal("a_b.txt", ListOf(Document).Items(0).Text)
+        Window.mnuCopy.PerformClick()
+        Assert.Equal("a_b.txt", Path.GetFileName(Clipboard.GetFileDropList()(0)))
         Raise(ListOf(Document), "OnAfterLabelEdit", New LabelEditEventArgs(0, "SUB"))
         Assert.Equal("a_b.txt:hello|Sub:folder", Shown(Document))
         Assert.True(Document.Unsaved)
