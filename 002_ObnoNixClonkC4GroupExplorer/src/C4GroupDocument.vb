@@ -957,7 +957,10 @@ Public Class C4GroupDocument
             End If
 
             Index += 1
-            If Index >= 100 Then Exit Sub
+            If Index >= 100 Then
+                ResumeUpdate()
+                Exit Sub
+            End If
 
             Filename = My.Resources.NewDirectory + String.Format(" ({0})", Index)
         Loop
