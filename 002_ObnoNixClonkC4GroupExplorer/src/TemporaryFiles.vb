@@ -37,7 +37,14 @@ Public Shared Function GetTempFileName(ByVal entry As C4GroupBaseEntry) As Strin
  TempFolders.Add(tempdir)
  Directory.CreateDirectory(tempdir)
  TempEntries.Add(entry, tempfile)
- entry.Save(tempfile)
+ Try
+  entry.Save(tempfile)
+ Catch
+  ' Not kept as extracted, so the next request writes it again; what the save left is deleted on exit.
+  TempEntries.Remove(entry)
+  TempFiles.Add(tempfile)
+  Throw
+ End Try
  Return tempfile
 End Function
 
