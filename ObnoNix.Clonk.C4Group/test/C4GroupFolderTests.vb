@@ -8,7 +8,7 @@ Public Class C4GroupFolderTests
     Implements IDisposable
 
     Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "C4GroupTests" & Guid.NewGuid().ToString("N"))
-    Private Shared ReadOnly Latin1 As Encoding = Encoding.GetEncoding("Windows-1252")
+    Private Shared ReadOnly Windows1252 As Encoding = Encoding.GetEncoding("Windows-1252")
 
     Public Sub New()
         Directory.CreateDirectory(Dir)
@@ -24,7 +24,7 @@ Public Class C4GroupFolderTests
     ''' <summary>Root: "Bom.txt" (EF BB BF first), "Sub" (with "x.txt" and "Deep" holding "y.txt").</summary>
     Private Function MakeArchive(ByVal Name As String, Optional ByVal Level As Integer = -1) As String
         Dim Root As New C4GroupFolder With {.Author = "Tester", .IsOriginalPackage = True, .LastModifyTime = #3/4/2020 5:06:07 AM#}
-        Root.SubEntries.Add(Text("Bom.txt", Latin1.GetString(New Byte() {&HEF, &HBB, &HBF, 65})))
+        Root.SubEntries.Add(Text("Bom.txt", Windows1252.GetString(New Byte() {&HEF, &HBB, &HBF, 65})))
         Dim SubFolder As New C4GroupFolder With {.FileName = "Sub", .Author = "Other"}
         SubFolder.SubEntries.Add(Text("x.txt", "hello"))
         Dim Deep As New C4GroupFolder With {.FileName = "Deep"}
@@ -52,7 +52,7 @@ Public Class C4GroupFolderTests
         Assert.Equal("Tester", Root.Author)
         Assert.True(Root.IsOriginalPackage)
         Assert.Equal(#3/4/2020 5:06:07 AM#, Root.LastModifyTime)
-        Assert.Equal(New Byte() {&HEF, &HBB, &HBF, 65}, Latin1.GetBytes(DirectCast(Root.SubEntries(0), C4GroupEntry).Content))
+        Assert.Equal(New Byte() {&HEF, &HBB, &HBF, 65}, Windows1252.GetBytes(DirectCast(Root.SubEntries(0), C4GroupEntry).Content))
         Dim SubFolder = DirectCast(Root.SubEntries(1), C4GroupFolder)
         Assert.Equal("Other", SubFolder.Author)
         Assert.False(SubFolder.IsOriginalPackage)
@@ -60,10 +60,10 @@ Public Class C4GroupFolderTests
         Assert.Equal("deep", DirectCast(DirectCast(SubFolder.SubEntries(1), C4GroupFolder).SubEntries(0), C4GroupEntry).Content)
 
         ' Every byte value survives an entry's round trip.
-        DirectCast(Root.SubEntries(0), C4GroupEntry).Content = Latin1.GetString(AllBytes)
+        DirectCast(Root.SubEntries(0), C4GroupEntry).Content = Windows1252.GetString(AllBytes)
         Root.Save(Path.Combine(Dir, "B.c4g"))
         Dim Again As New C4GroupFolder(Path.Combine(Dir, "B.c4g"))
-        Assert.Equal(AllBytes, Latin1.GetBytes(DirectCast(Again.SubEntries(0), C4GroupEntry).Content))
+        Assert.Equal(AllBytes, Windows1252.GetBytes(DirectCast(Again.SubEntries(0), C4GroupEntry).Content))
         Assert.Equal(256, Again.SubEntries(0).FileSize)
     End Sub
 
@@ -111,7 +111,7 @@ Public Class C4GroupFolderTests
         Assert.Equal("Tester", DirectCast(C4GroupFolder.LoadEntry(MakeArchive("A.c4g")), C4GroupFolder).Author)
         Dim Entry = DirectCast(C4GroupFolder.LoadEntry(Other), C4GroupEntry)
         Assert.Equal("bom.txt", Entry.FileName)
-        Assert.Equal(New Byte() {&HEF, &HBB, &HBF, 65, 200}, Latin1.GetBytes(Entry.Content))
+        Assert.Equal(New Byte() {&HEF, &HBB, &HBF, 65, 200}, Windows1252.GetBytes(Entry.Content))
         Assert.Throws(Of FileNotFoundException)(Function() C4GroupFolder.LoadEntry(Path.Combine(Dir, "missing")))
     End Sub
 

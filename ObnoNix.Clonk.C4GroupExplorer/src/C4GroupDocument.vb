@@ -1186,7 +1186,7 @@ Public Class C4GroupDocument
 
         ' Active document -> Update the toolbar/menubar in the MainForm
         If MyBase.Manager.IsDocumentActive(Me) Then
-            Dim ListsEmpty = ListView.Items.Count <= 0, SomthingSelected = ListView.SelectedIndices.Count > 0
+            Dim ListsEmpty = ListView.Items.Count <= 0, SomethingSelected = ListView.SelectedIndices.Count > 0
 
             MyBase.Manager.UserInterface.Address = InnerPath(True)
 
@@ -1195,16 +1195,16 @@ Public Class C4GroupDocument
             MyBase.Manager.UserInterface.Properties.Enabled = True
 
             ' Edit
-            MyBase.Manager.UserInterface.Cut.Enabled = SomthingSelected
-            MyBase.Manager.UserInterface.Copy.Enabled = SomthingSelected
+            MyBase.Manager.UserInterface.Cut.Enabled = SomethingSelected
+            MyBase.Manager.UserInterface.Copy.Enabled = SomethingSelected
             ' Paste follows the clipboard, so it is evaluated on each refresh, which includes the
             ' opening of the context menu.
             MyBase.Manager.UserInterface.Paste.Enabled = My.Computer.Clipboard.ContainsFileDropList
-            MyBase.Manager.UserInterface.Delete.Enabled = SomthingSelected
+            MyBase.Manager.UserInterface.Delete.Enabled = SomethingSelected
             MyBase.Manager.UserInterface.SelectAll.Enabled = Not ListsEmpty
             MyBase.Manager.UserInterface.InvertSelection.Enabled = Not ListsEmpty
-            MyBase.Manager.UserInterface.Rename.Enabled = SomthingSelected
-            MyBase.Manager.UserInterface.Extract.Enabled = SomthingSelected
+            MyBase.Manager.UserInterface.Rename.Enabled = SomethingSelected
+            MyBase.Manager.UserInterface.Extract.Enabled = SomethingSelected
             MyBase.Manager.UserInterface.AddFile.Enabled = True
             MyBase.Manager.UserInterface.CreateDirectory.Enabled = True
 

@@ -26,7 +26,7 @@ Partial Class SearchDialog
 		Me.rbMethodRegularExpressions = New System.Windows.Forms.RadioButton()
 		Me.rbMethodWildcards = New System.Windows.Forms.RadioButton()
 		Me.rbMethodTextMatch = New System.Windows.Forms.RadioButton()
-		Me.TextBox1 = New System.Windows.Forms.TextBox()
+		Me.txtSearch = New System.Windows.Forms.TextBox()
 		Me.TableLayout = New System.Windows.Forms.TableLayoutPanel()
 		Me.gbOptions = New System.Windows.Forms.GroupBox()
 		Me.cbIgnoreCase = New System.Windows.Forms.CheckBox()
@@ -91,14 +91,14 @@ Partial Class SearchDialog
 		Me.rbMethodTextMatch.Text = "Text match"
 		Me.rbMethodTextMatch.UseVisualStyleBackColor = True
 		'
-		'TextBox1
+		'txtSearch
 		'
-		Me.TableLayout.SetColumnSpan(Me.TextBox1, 2)
-		Me.TextBox1.Dock = System.Windows.Forms.DockStyle.Fill
-		Me.TextBox1.Location = New System.Drawing.Point(3, 3)
-		Me.TextBox1.Name = "TextBox1"
-		Me.TextBox1.Size = New System.Drawing.Size(319, 20)
-		Me.TextBox1.TabIndex = 0
+		Me.TableLayout.SetColumnSpan(Me.txtSearch, 2)
+		Me.txtSearch.Dock = System.Windows.Forms.DockStyle.Fill
+		Me.txtSearch.Location = New System.Drawing.Point(3, 3)
+		Me.txtSearch.Name = "txtSearch"
+		Me.txtSearch.Size = New System.Drawing.Size(319, 20)
+		Me.txtSearch.TabIndex = 0
 		'
 		'TableLayout
 		'
@@ -108,7 +108,7 @@ Partial Class SearchDialog
 		Me.TableLayout.ColumnCount = 2
 		Me.TableLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
 		Me.TableLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
-		Me.TableLayout.Controls.Add(Me.TextBox1, 0, 0)
+		Me.TableLayout.Controls.Add(Me.txtSearch, 0, 0)
 		Me.TableLayout.Controls.Add(Me.gbMethod, 0, 1)
 		Me.TableLayout.Controls.Add(Me.gbOptions, 1, 1)
 		Me.TableLayout.Controls.Add(Me.gbDocuments, 0, 2)
@@ -249,7 +249,7 @@ Partial Class SearchDialog
 
 	End Sub
 	Friend WithEvents gbMethod As System.Windows.Forms.GroupBox
-	Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+	Friend WithEvents txtSearch As System.Windows.Forms.TextBox
 	Friend WithEvents rbMethodTextMatch As System.Windows.Forms.RadioButton
 	Friend WithEvents TableLayout As System.Windows.Forms.TableLayoutPanel
 	Friend WithEvents rbMethodRegularExpressions As System.Windows.Forms.RadioButton
