@@ -150,7 +150,6 @@ Public Class C4GroupDocument
         ListView.AllowColumnReorder = True
         ListView.AllowDrop = True
         ListView.ContextMenuStrip = ContextMenu
-        ListView.FullRowSelect = True
         ListView.HideSelection = False
         ListView.LabelEdit = C4Registration.Instance.Registered
         ListView.LargeImageList = FileExtensionManager.Instance.FileIconImageList
