@@ -113,7 +113,7 @@ Public Class EditJobTests
                 ' The list has accepted the drag: release the button, which Mono's drag loop reads from its queue
                 Dim Msg = GetType(Control).Assembly.GetType("System.Windows.Forms.Msg")
                 GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage", BindingFlags.NonPublic Or BindingFlags.Static, Nothing,
-                    {GetType(IntPtr), Msg, GetType(IntPtr), GetType(IntPtr)}, Nothing).Invoke(Nothing, {List.Handle, [Enum].ToObject(Msg, &H202), IntPtr.Zero, IntPtr.Zero})
+                    {GetType(IntPtr), Msg, GetType(IntPtr), GetType(IntPtr)}, Nothing).Invoke(Nothing, {List.Handle, [Enum].Parse(Msg, "WM_LBUTTONUP"), IntPtr.Zero, IntPtr.Zero})
             End Sub
         Dim Asked = AnswerOverwriting("btnAutoRename")
         Cursor.Position = List.PointToScreen(New Drawing.Point(List.Width \ 2, List.Height \ 2))
