@@ -157,38 +157,38 @@ Public Class C4GroupFolder
         Me.LastModifyTime = Helper.ConvertDate(CInt(BitConverter.ToUInt32(bHeader, Header.OffsetLastModifyTime)))
         Me.IsOriginalPackage = BitConverter.ToUInt32(bHeader, Header.OffsetIsOriginalPackage) = Header.IsOriginalPackageTrueValue
 
-        Dim ab_tEntries() As Byte
+        Dim abTOCEntry() As Byte
 
-        ReDim ab_tEntries(TOCEntry.Length - 1)
+        ReDim abTOCEntry(TOCEntry.Length - 1)
         ' All records are read before any content, because contents are located by offset in
         ' the data that follows them.
         For i As Integer = 0 To cEntries - 1
-            If msData.Read(ab_tEntries, 0, TOCEntry.Length) < TOCEntry.Length Then
+            If msData.Read(abTOCEntry, 0, TOCEntry.Length) < TOCEntry.Length Then
                 Throw New C4GroupException("C4Group file does not contain a complete table of contents!")
             End If
 
             Dim newEntry As C4GroupBaseEntry
-            If BitConverter.ToUInt32(ab_tEntries, TOCEntry.OffsetIsGroup) <> 0 Then
+            If BitConverter.ToUInt32(abTOCEntry, TOCEntry.OffsetIsGroup) <> 0 Then
                 newEntry = New C4GroupFolder()
             Else
                 newEntry = New C4GroupEntry()
             End If
-            newEntry.FileName = Helper.StdEncoding.GetString(ab_tEntries, TOCEntry.OffsetFilename, &H100).TrimEnd(Convert.ToChar(0))
-            newEntry.FileSizeInternal = CInt(BitConverter.ToUInt32(ab_tEntries, TOCEntry.OffsetFileSize))
-            newEntry.FileOffsetInternal = CInt(BitConverter.ToUInt32(ab_tEntries, TOCEntry.OffsetFileOffset))
-            newEntry.LastModifyTime = Helper.ConvertDate(CInt(BitConverter.ToUInt32(ab_tEntries, TOCEntry.OffsetLastModifyTime)))
+            newEntry.FileName = Helper.StdEncoding.GetString(abTOCEntry, TOCEntry.OffsetFilename, &H100).TrimEnd(Convert.ToChar(0))
+            newEntry.FileSizeInternal = CInt(BitConverter.ToUInt32(abTOCEntry, TOCEntry.OffsetFileSize))
+            newEntry.FileOffsetInternal = CInt(BitConverter.ToUInt32(abTOCEntry, TOCEntry.OffsetFileOffset))
+            newEntry.LastModifyTime = Helper.ConvertDate(CInt(BitConverter.ToUInt32(abTOCEntry, TOCEntry.OffsetLastModifyTime)))
 
             Me._SubEntries.Add(newEntry)
         Next
         ' Offsets and sizes index this string by character; nested folders are parsed
         ' recursively from their slice with the same layout.
         Dim srData As New StreamReader(msData, Helper.StdEncoding, False)
-        Dim cnt As String = srData.ReadToEnd()
+        Dim szDataSection As String = srData.ReadToEnd()
         For Each Entry As C4GroupBaseEntry In Me.SubEntries
             If TypeOf Entry Is C4GroupEntry Then
-                CType(Entry, C4GroupEntry).Content = cnt.Substring(Entry.FileOffsetInternal, Entry.FileSizeInternal)
+                CType(Entry, C4GroupEntry).Content = szDataSection.Substring(Entry.FileOffsetInternal, Entry.FileSizeInternal)
             ElseIf TypeOf Entry Is C4GroupFolder Then
-                CType(Entry, C4GroupFolder).LoadUncompressed(cnt.Substring(Entry.FileOffsetInternal, Entry.FileSizeInternal))
+                CType(Entry, C4GroupFolder).LoadUncompressed(szDataSection.Substring(Entry.FileOffsetInternal, Entry.FileSizeInternal))
             End If
         Next
         msData.Close()

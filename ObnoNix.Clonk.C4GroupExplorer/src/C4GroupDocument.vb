@@ -412,14 +412,14 @@ Public Class C4GroupDocument
         If Not C4Registration.Instance.Registered Then Exit Sub
 
         ' Store the content temporarily
-        Dim cnt As New List(Of String)
+        Dim Content As New List(Of String)
 
         For Each item As ListViewItem In ListView.SelectedItems
-            cnt.Add(TemporaryFiles.GetTempFileName(item.Tag))
+            Content.Add(TemporaryFiles.GetTempFileName(item.Tag))
         Next
 
         ' Mono's SetFileDropList stores a StringCollection, which no drop target can read: hand a String()
-        Dim dat As New DataObject(DataFormats.FileDrop, cnt.ToArray())
+        Dim dat As New DataObject(DataFormats.FileDrop, Content.ToArray())
 
         ' Only Copy is offered, so the entries always stay in the archive after a drag.
         ListView.DoDragDrop(dat, DragDropEffects.Copy Or DragDropEffects.Scroll)
