@@ -147,8 +147,11 @@ Public Class MainForm
     End Function
 
     Public Sub RemoveDocumentUI(ByVal UI As IDocumentUI) Implements IUserInterface.RemoveDocumentUI
-        ' Mono's TabControl keeps a removed last page selected and fails when the focus moves on.
-        If tcDocuments.TabCount = 1 Then tcDocuments.SelectedIndex = -1
+        ' Once the selected page is removed, Mono's TabControl shows none of the others, or fails when the
+        ' focus moves on: the page before it, else the one after it (or none), is selected first.
+        If tcDocuments.SelectedTab Is UI Then
+            tcDocuments.SelectedIndex = If(tcDocuments.SelectedIndex = 0 AndAlso tcDocuments.TabCount > 1, 1, tcDocuments.SelectedIndex - 1)
+        End If
         tcDocuments.TabPages.Remove(DirectCast(UI, DocumentTabPage))
         DirectCast(UI, DocumentTabPage).Dispose()
         UpdateActivePage()

@@ -59,6 +59,9 @@ Public Class ArchiveJobTests
         Assert.True(Document.Unsaved)
         Window.mnuSave.PerformClick()
         Assert.Equal("x.txt", Window.tcDocuments.SelectedTab.Text)
+        ' Closed while the user's typing has the focus in it.
+        Window.Activate()
+        Box.Focus()
         Window.mnuClose.PerformClick()
         Assert.True(Window.IsDocumentActive(Document))
         Assert.Empty(Document.SubDocuments)

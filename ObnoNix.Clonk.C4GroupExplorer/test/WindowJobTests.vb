@@ -74,7 +74,12 @@ Public Class WindowJobTests
         Assert.False(Window.Save.Enabled OrElse Window.Cut.Enabled OrElse Window.AddFile.Enabled)
         Assert.Equal("", Window.Address)
 
+        ' Closing the shown one of two documents shows the other.
         Window.mnuNew.PerformClick()
+        Window.mnuNew.PerformClick()
+        Window.tcDocuments.SelectedIndex = 0
+        Window.mnuClose.PerformClick()
+        Assert.True(Window.tcDocuments.SelectedTab.Visible)
         Window.mnuCreateDirectory.PerformClick()
         AnswerMessageBox(DialogResult.Cancel)
         Window.mnuExit.PerformClick()
